@@ -8,7 +8,7 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Implements IDisposable
 
-        Friend ReadOnly Sqlite As New SqliteConnection("Data Source=:memory:")
+        Friend ReadOnly sqlite As New SqliteConnection("Data Source=:memory:")
         Private ReadOnly databasePath As String
 
         Public Sub New(ByVal connectionString As String)
@@ -23,8 +23,8 @@ Namespace Global.System.Data.OleDb
             For Each table As String In MdbTools("mdb-tables", "-1 ", "").Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
                 script &= MdbTools("mdb-export", "-I sqlite ", " """ & table & """")
             Next
-            Sqlite.Open()
-            Using command As New SqliteCommand(script, Sqlite)
+            sqlite.Open()
+            Using command As New SqliteCommand(script, sqlite)
                 command.ExecuteNonQuery()
             End Using
         End Sub
@@ -53,7 +53,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Sqlite.Dispose()
+            sqlite.Dispose()
         End Sub
     End Class
 
@@ -63,7 +63,7 @@ Namespace Global.System.Data.OleDb
         Private ReadOnly command As SqliteCommand
 
         Public Sub New(ByVal commandText As String, ByVal connection As OleDbConnection)
-            command = New SqliteCommand(commandText, connection.Sqlite)
+            command = New SqliteCommand(commandText, connection.sqlite)
         End Sub
 
         Public ReadOnly Property Parameters As SqliteParameterCollection
