@@ -88,7 +88,7 @@ Public Class Form1
         DataGridView1.Columns.Add(column)
     End Sub
 
-    Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnListClients.Click
+    Private Sub btnListClients_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnListClients.Click
         ' Old rows are cleared before validation, so they never appear beside a new message.
         ClearResults()
 
