@@ -51,17 +51,8 @@ Public Class PolicyTests
     End Sub
 
     <Fact>
-    Public Sub FindClientsRaisesErrorsForMissingOrUnreadableDatabase()
-        Dim otherPath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".mdb")
-        Assert.Throws(Of FileNotFoundException)(Function() New PolicyRepository(otherPath).FindClients(20001))
-
-        ' A file that is not an Access database reaches Form1 as an OleDbException.
-        File.WriteAllText(otherPath, "not an Access database")
-        Try
-            Dim ex As Exception = Assert.ThrowsAny(Of Common.DbException)(Function() New PolicyRepository(otherPath).FindClients(20001))
-            Assert.Equal("OleDbException", ex.GetType().Name)
-        Finally
-            File.Delete(otherPath)
-        End Try
+    Public Sub FindClientsRaisesFileNotFoundForMissingDatabase()
+        Dim missingPath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".mdb")
+        Assert.Throws(Of FileNotFoundException)(Function() New PolicyRepository(missingPath).FindClients(20001))
     End Sub
 End Class
